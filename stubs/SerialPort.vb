@@ -1,0 +1,106 @@
+' Stand-in for System.IO.Ports.SerialPort, compiled in place of System.dll's off Windows (see the
+' .vbproj): Mono's does not implement ReceivedBytesThreshold or raise DataReceived. It has only the
+' members the program calls. The base station stand-in (BaseStation.vb) is plugged into COM1.
+Imports System.ComponentModel
+Imports System.Threading
+
+Namespace Global.System.IO.Ports
+
+    Public Class SerialPort
+        Inherits Component
+
+        Public Event DataReceived As SerialDataReceivedEventHandler
+
+        Public Property BaudRate As Integer = 9600
+        Public Property ReceivedBytesThreshold As Integer = 1
+
+        Private ReadOnly station As New BaseStation()
+        Private ReadOnly received As New List(Of Byte)
+        Private name As String = "COM1"
+        Private isOpen As Boolean
+        ' Bumped by Open, Write and Close; bytes on their way arrive only while it stays the same.
+        Private session As Integer
+
+        Public Sub New(ByVal container As IContainer)
+            container.Add(Me)
+        End Sub
+
+        Public Property PortName As String
+            Get
+                Return name
+            End Get
+            Set(ByVal value As String)
+                If isOpen Then Throw New InvalidOperationException("The PortName cannot be set while the port is open.")
+                name = value
+            End Set
+        End Property
+
+        Public ReadOnly Property BytesToRead As Integer
+            Get
+                SyncLock received
+                    Return received.Count
+                End SyncLock
+            End Get
+        End Property
+
+        Public Sub Open()
+            If isOpen Then Throw New InvalidOperationException("The port is already open.")
+            If name <> "COM1" Then Throw New IOException("The port '" & name & "' does not exist.")
+            isOpen = True
+            ' A node switched on while the port is open, with nothing written, announces itself.
+            Arrive(station.Announcement(), 1000)
+        End Sub
+
+        Public Sub Close()
+            SyncLock received
+                isOpen = False
+                session += 1
+                received.Clear()
+            End SyncLock
+        End Sub
+
+        Public Sub Write(ByVal buffer() As Byte, ByVal offset As Integer, ByVal count As Integer)
+            If Not isOpen Then Throw New InvalidOperationException("The port is closed.")
+            Dim command(count - 1) As Byte
+            Array.Copy(buffer, offset, command, 0, count)
+            Arrive(station.Answer(command), 100)
+        End Sub
+
+        Public Function Read(ByVal buffer() As Byte, ByVal offset As Integer, ByVal count As Integer) As Integer
+            SyncLock received
+                count = Math.Min(count, received.Count)
+                received.CopyTo(0, buffer, offset, count)
+                received.RemoveRange(0, count)
+            End SyncLock
+            Return count
+        End Function
+
+        ' The bytes come in one piece after the delay, on a worker thread, unless the port is
+        ' written to or closed meanwhile; DataReceived follows once the threshold is reached.
+        Private Sub Arrive(ByVal bytes() As Byte, ByVal delay As Integer)
+            Dim expected As Integer
+            SyncLock received
+                session += 1
+                expected = session
+            End SyncLock
+            If bytes.Length = 0 Then Return
+            ThreadPool.QueueUserWorkItem(
+                Sub(state)
+                    Thread.Sleep(delay)
+                    SyncLock received
+                        If session <> expected Then Return
+                        received.AddRange(bytes)
+                        If received.Count < ReceivedBytesThreshold Then Return
+                    End SyncLock
+                    ' The program reads nothing from the event's arguments, which System.dll
+                    ' alone can construct.
+                    RaiseEvent DataReceived(Me, Nothing)
+                End Sub)
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            Close()
+            MyBase.Dispose(disposing)
+        End Sub
+    End Class
+End Namespace
