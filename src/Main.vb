@@ -738,13 +738,12 @@ L0:
 
     ''' <summary>
     ''' The parameter has no type, so it is an Object and its indexing is late-bound. The loop makes
-    ''' 132 values and reads up to index 265, so it must only be called after the 267-byte length
-    ''' test.
+    ''' 132 values from indexes 1 to 264, so it must only be called after the 267-byte length test.
     ''' </summary>
     Private Function MakeDataPoints(ByVal arrbytes) As String
         Dim MyString As String = vbCrLf & "132 Data Points: "
         Dim iCounter As Integer
-        For iCounter = 2 To 264 Step 2
+        For iCounter = 1 To 263 Step 2
             'data points can be converted directly to integers from their byte values
             'note that data is sent MSB first
             MyString = MyString & " " & Str((arrbytes(iCounter) * 256) + arrbytes(iCounter + 1))

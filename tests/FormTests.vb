@@ -104,7 +104,11 @@ Public Class FormTests
         form.numPageNumber.Value = 3
         Send("Download Page", "132 Data Points")
         Assert.That(form.txtEvents.Lines, Has.Member("Response successful!"))
-        Assert.That(Bytes(form.txtResponseReceived), Has.Length.EqualTo(267))
+        Dim reply() As String = Bytes(form.txtResponseReceived)
+        Dim points() As String = form.txtEvents.Lines(form.txtEvents.Lines.Length - 1).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.That(points, Has.Length.EqualTo(3 + 132))
+        Assert.That(CInt(points(3)), [Is].EqualTo(CInt(reply(1)) * 256 + CInt(reply(2))))
+        Assert.That(CInt(points(134)), [Is].EqualTo(CInt(reply(263)) * 256 + CInt(reply(264))))
     End Sub
 
     <Test>
