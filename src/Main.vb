@@ -513,7 +513,7 @@ L0:
         On Error GoTo L0
         Me.SerialPort1.PortName = "COM" & Trim(Str(Me.numCommPort.Value)) 'set serial port to correct com port (from num updown object)
         ' ReceivedBytesThreshold is not set here, so the value left by the previous command still
-        ' applies. The port stays open after this function returns.
+        ' applies.
         Me.SerialPort1.Open()
 
         'fill arrBytes
@@ -524,6 +524,7 @@ L0:
         'can hold values between 0 and 255 we don't need all of this manipulation-use the least significant byte of the node address which is set in the node address numericupdown
 
         Me.SerialPort1.Write(arrBytes, 0, 3)
+        Me.SerialPort1.Close() 'no response to wait for
         ParseArray("Command", arrBytes)
 
         'no response for initiate sleep mode command(!)
@@ -640,7 +641,7 @@ L0:
         Dim iCounter As Double
         Dim dblCheckSumTotal As Double
         Me.SerialPort1.PortName = "COM" & Trim(Str(Me.numCommPort.Value)) 'set serial port to correct com port (from num updown object)
-        ' ReceivedBytesThreshold is not set here either; the port is left open.
+        ' ReceivedBytesThreshold is not set here either.
         Me.SerialPort1.Open()
 
         'fill arrBytes
@@ -670,6 +671,7 @@ L0:
         arrBytes(17) = dblCheckSumTotal Mod 256
 
         Me.SerialPort1.Write(arrBytes, 0, 18)
+        Me.SerialPort1.Close() 'no response to wait for
         ParseArray("Command", arrBytes)
 
         'no response for trigger armed datalogging command(!)
@@ -887,7 +889,7 @@ L0:
     Private Function Auto_Balance_Channel() As Boolean
         On Error GoTo L0
         Me.SerialPort1.PortName = "COM" & Trim(Str(Me.numCommPort.Value)) 'set serial port to correct com port (from num updown object)
-        ' ReceivedBytesThreshold is not set here, and the port stays open after the send.
+        ' ReceivedBytesThreshold is not set here.
         Me.SerialPort1.Open()
 
         'fill arrBytes
@@ -900,6 +902,7 @@ L0:
         arrBytes(5) = &H0
 
         Me.SerialPort1.Write(arrBytes, 0, 6)
+        Me.SerialPort1.Close() 'no response to wait for
         ParseArray("Command", arrBytes)
 
         'no response for auto balance

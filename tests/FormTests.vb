@@ -87,6 +87,15 @@ Public Class FormTests
         Next
     End Sub
 
+    <TestCase("Initiate Sleep Mode")>
+    <TestCase("Trigger Armed Datalogging")>
+    <TestCase("Auto-Balance Channel")>
+    Public Sub CommandAfterOneWithNoReplySucceedsAtFirstPress(first As String)
+        Send(first, "Command was sent!")
+        Send("Short Ping", "Response successful!")
+        Assert.That(form.txtEvents.Lines, Has.Member("Response successful!"))
+    End Sub
+
     <Test>
     Public Sub EEPROMValueWrittenIsReadBack()
         form.numEEPROMAddress.Value = 4
