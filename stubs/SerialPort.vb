@@ -1,6 +1,8 @@
 ' Stand-in for System.IO.Ports.SerialPort, compiled in place of System.dll's off Windows (see the
 ' .vbproj): Mono's does not implement ReceivedBytesThreshold or raise DataReceived. It has only the
 ' members the program calls. The base station stand-in (BaseStation.vb) is plugged into COM1.
+' DataReceived is raised on the thread that opened the port: Windows hands a text box written from
+' another thread to its own, but Mono's text boxes break when DataReceived writes them off theirs.
 Imports System.ComponentModel
 Imports System.Threading
 
@@ -18,6 +20,7 @@ Namespace Global.System.IO.Ports
         Private ReadOnly received As New List(Of Byte)
         Private name As String = "COM1"
         Private isOpen As Boolean
+        Private opener As SynchronizationContext
         ' Bumped by Open, Write and Close; bytes on their way arrive only while it stays the same.
         Private session As Integer
 
@@ -37,9 +40,7 @@ Namespace Global.System.IO.Ports
 
         Public ReadOnly Property BytesToRead As Integer
             Get
-                SyncLock received
-                    Return received.Count
-                End SyncLock
+                Return received.Count
             End Get
         End Property
 
@@ -47,16 +48,15 @@ Namespace Global.System.IO.Ports
             If isOpen Then Throw New InvalidOperationException("The port is already open.")
             If name <> "COM1" Then Throw New IOException("The port '" & name & "' does not exist.")
             isOpen = True
+            opener = SynchronizationContext.Current
             ' A node switched on while the port is open, with nothing written, announces itself.
             Arrive(station.Announcement(), 1000)
         End Sub
 
         Public Sub Close()
-            SyncLock received
-                isOpen = False
-                session += 1
-                received.Clear()
-            End SyncLock
+            isOpen = False
+            session += 1
+            received.Clear()
         End Sub
 
         Public Sub Write(ByVal buffer() As Byte, ByVal offset As Integer, ByVal count As Integer)
@@ -67,34 +67,29 @@ Namespace Global.System.IO.Ports
         End Sub
 
         Public Function Read(ByVal buffer() As Byte, ByVal offset As Integer, ByVal count As Integer) As Integer
-            SyncLock received
-                count = Math.Min(count, received.Count)
-                received.CopyTo(0, buffer, offset, count)
-                received.RemoveRange(0, count)
-            End SyncLock
+            count = Math.Min(count, received.Count)
+            received.CopyTo(0, buffer, offset, count)
+            received.RemoveRange(0, count)
             Return count
         End Function
 
-        ' The bytes come in one piece after the delay, on a worker thread, unless the port is
-        ' written to or closed meanwhile; DataReceived follows once the threshold is reached.
+        ' The bytes come in one piece after the delay, unless the port is written to or closed
+        ' meanwhile; DataReceived follows once the threshold is reached.
         Private Sub Arrive(ByVal bytes() As Byte, ByVal delay As Integer)
-            Dim expected As Integer
-            SyncLock received
-                session += 1
-                expected = session
-            End SyncLock
+            session += 1
+            Dim expected As Integer = session
             If bytes.Length = 0 Then Return
             ThreadPool.QueueUserWorkItem(
                 Sub(state)
                     Thread.Sleep(delay)
-                    SyncLock received
-                        If session <> expected Then Return
-                        received.AddRange(bytes)
-                        If received.Count < ReceivedBytesThreshold Then Return
-                    End SyncLock
-                    ' The program reads nothing from the event's arguments, which System.dll
-                    ' alone can construct.
-                    RaiseEvent DataReceived(Me, Nothing)
+                    opener.Post(
+                        Sub(nothingPassed)
+                            If session <> expected Then Return
+                            received.AddRange(bytes)
+                            ' The program reads nothing from the event's arguments, which
+                            ' System.dll alone can construct.
+                            If received.Count >= ReceivedBytesThreshold Then RaiseEvent DataReceived(Me, Nothing)
+                        End Sub, Nothing)
                 End Sub)
         End Sub
 
