@@ -160,8 +160,8 @@ Public Class Main
         'dimension global arrBytes as of the total number of bytes held in the serial port buffer
         ReDim arrBytes(UpperLimitOfArray)
 
-        'read _ENTIRE_ buffer off serial port and store in arrBytes
-        Me.SerialPort1.Read(arrBytes, 0, Me.SerialPort1.BytesToRead)
+        'read the bytes counted above off serial port and store in arrBytes
+        Me.SerialPort1.Read(arrBytes, 0, UpperLimitOfArray + 1)
 
         ' Each command function opens the port itself, so it must be closed once the reply is in.
         ' Opening a port that is already open raises an error, which sends that command to its L0
@@ -924,13 +924,13 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Sends nothing. It only opens the port and waits for the 25-byte threshold to be reached by
+    ''' Sends nothing. It only opens the port and waits for the 26-byte threshold to be reached by
     ''' bytes the node sends on its own.
     ''' </summary>
     Private Function Node_Discovery() As Boolean
         On Error GoTo L0
         Me.SerialPort1.PortName = "COM" & Trim(Str(Me.numCommPort.Value)) 'set serial port to correct com port (from num updown object)
-        Me.SerialPort1.ReceivedBytesThreshold = 25
+        Me.SerialPort1.ReceivedBytesThreshold = 26
         Me.SerialPort1.Open()
 
         EventHandler("Awaiting node power on...")

@@ -73,8 +73,9 @@ Namespace Global.System.IO.Ports
             Return count
         End Function
 
-        ' The bytes come in one piece after the delay, unless the port is written to or closed
-        ' meanwhile; DataReceived follows once the threshold is reached.
+        ' The bytes come one by one after the delay, as a line delivers them, unless the port is
+        ' written to or closed meanwhile; DataReceived follows each byte once the threshold is
+        ' reached.
         Private Sub Arrive(ByVal bytes() As Byte, ByVal delay As Integer)
             session += 1
             Dim expected As Integer = session
@@ -84,11 +85,13 @@ Namespace Global.System.IO.Ports
                     Thread.Sleep(delay)
                     opener.Post(
                         Sub(nothingPassed)
-                            If session <> expected Then Return
-                            received.AddRange(bytes)
-                            ' The program reads nothing from the event's arguments, which
-                            ' System.dll alone can construct.
-                            If received.Count >= ReceivedBytesThreshold Then RaiseEvent DataReceived(Me, Nothing)
+                            For Each item As Byte In bytes
+                                If session <> expected Then Return
+                                received.Add(item)
+                                ' The program reads nothing from the event's arguments, which
+                                ' System.dll alone can construct.
+                                If received.Count >= ReceivedBytesThreshold Then RaiseEvent DataReceived(Me, Nothing)
+                            Next
                         End Sub, Nothing)
                 End Sub)
         End Sub
