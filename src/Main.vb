@@ -5,10 +5,6 @@ Public Class Main
         ' numEEPROMValue; this setting is what lets those writes go through without an exception.
         Control.CheckForIllegalCrossThreadCalls = False 'for our sample code we will allow cross thread calls on our form
 
-        Control.CheckForIllegalCrossThreadCalls = False 'for our sample code we will allow cross thread calls on our form
-
-        Control.CheckForIllegalCrossThreadCalls = False 'for our sample code we will allow cross thread calls on our form
-
         cmbCommand.Items.Add("Short Ping")
         cmbCommand.Items.Add("Long Ping")
         cmbCommand.Items.Add("Read Node EEPROM")
